@@ -1,0 +1,59 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents nudCut As NumericUpDown
+    Friend WithEvents Label1 As Label
+    Friend WithEvents btnVolCut As Button
+    Friend WithEvents lblSelected As Label
+    Friend WithEvents lblTitle As Label
+    Friend WithEvents tbxMada As TextBox
+    Friend WithEvents tbxFolder As TextBox
+    Friend WithEvents tbxTouroku As TextBox
+    Friend WithEvents tbxEnsou As TextBox
+    Friend WithEvents btnVDown As Button
+    Friend WithEvents btnVUp As Button
+    Friend WithEvents Quit As Button
+    Friend WithEvents FadeOut As Button
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Friend WithEvents FadeTimerMain As Timer
+    Friend WithEvents FadeTimerSub As Timer
+    Friend WithEvents lblKakunin As Label
+    Friend WithEvents lbxMList As ListBox
+    Friend WithEvents TimerChange As Timer
+    Friend WithEvents tbFade As TrackBar
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents LblNow As Label
+    Friend WithEvents TmrNow As Timer
+    Friend WithEvents LblT1S As Label
+    Friend WithEvents BtnT1P As Button
+    Friend WithEvents BtnT1M As Button
+    Friend WithEvents BtnT1PP As Button
+    Friend WithEvents BtnT1PPP As Button
+    Friend WithEvents BtnT1MM As Button
+    Friend WithEvents BtnT1MMM As Button
+    Friend WithEvents LblDiff1 As Label
+    Friend WithEvents LblTimer2 As Label
+    Friend WithEvents BtnReset As Button
+    Friend WithEvents HowToUse As TabPage
+    Friend WithEvents Label4 As Label
+    Friend WithEvents NudNumOfButton As NumericUpDown
+    Friend WithEvents CbxTimer As CheckBox
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents RdColorPaternE As RadioButton
+    Friend WithEvents RdColorPaternD As RadioButton
+    Friend WithEvents RdColorPaternC As RadioButton
+    Friend WithEvents RdColorPaternB As RadioButton
+    Friend WithEvents RdColorPaternA As RadioButton
+    Friend WithEvents Button2 As Button
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents TbxColorPattern As TextBox
+
+    Friend WithEvents PageE As TabPage
+    Friend WithEvents Page10 As TabPage
+    Friend WithEvents Page9 As TabPage
+    Friend WithEvents Page8 As TabPage
+    Friend WithEvents Page7 As TabPage
+    Friend WithEvents Page6 As TabPage
+End Class
