@@ -714,6 +714,48 @@ Partial Public Class Main
 
     End Sub
 
+    ''' <summary>
+    ''' 再生履歴：再生した時刻、タイトル、ファイル名（またはフォルダ名）を記録する
+    ''' </summary>
+    Private Sub WriteLog(MB As MusicButton)
+        Dim constr As New SqliteConnectionStringBuilder
+        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+
+        Using conn As New SqliteConnection(constr.ConnectionString)
+            conn.Open()
+            Using cmd As New SqliteCommand("INSERT INTO Log (PlayTime, Title, Filename) VALUES (@PlayTime, @Title, @Filename)", conn)
+                cmd.Parameters.AddWithValue("@PlayTime", Now.ToString("yyyy-MM-dd HH:mm:ss"))
+                cmd.Parameters.AddWithValue("@Title", MB.Title)
+                cmd.Parameters.AddWithValue("@Filename", MB.FileNameFull.Substring(MB.FileNameFull.LastIndexOf("\") + 1))
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 選んだ日の再生履歴を古い順に表示する
+    ''' </summary>
+    Private Sub DtpLog_ValueChanged(sender As Object, e As EventArgs) Handles DtpLog.ValueChanged
+        Dim constr As New SqliteConnectionStringBuilder
+        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+
+        ' PlayTime is typed as a date so that the format set on column 0 applies.
+        Dim dt As New DataTable
+        dt.Columns.Add("PlayTime", GetType(Date))
+        dt.Columns.Add("Title", GetType(String))
+        dt.Columns.Add("Filename", GetType(String))
+
+        Using conn As New SqliteConnection(constr.ConnectionString)
+            conn.Open()
+            Using cmd As New SqliteCommand("SELECT PlayTime, Title, Filename FROM Log WHERE PlayTime LIKE @Day ORDER BY PlayTime", conn)
+                cmd.Parameters.AddWithValue("@Day", DtpLog.Value.ToString("yyyy-MM-dd") & "%")
+                FillDataTable(cmd, dt)
+            End Using
+        End Using
+
+        DgvLog.DataSource = dt
+    End Sub
+
     Private Sub setMB()
         '状態：読込済
         Dim FlmColl As New List(Of FlowLayoutPanel)

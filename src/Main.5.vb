@@ -57,6 +57,25 @@ Partial Public Class Main
         End If
     End Sub
 
+    Private Sub PageTab_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles PageTab.MouseDown
+        ' Only a left-button press on a tab header starts a drag.
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            _draggedTab = GetHoveredTab(e.Location)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The tab whose header contains the point, or Nothing.
+    ''' </summary>
+    Private Function GetHoveredTab(pt As Point) As TabPage
+        For i As Integer = 0 To PageTab.TabPages.Count - 1
+            If PageTab.GetTabRect(i).Contains(pt) Then
+                Return PageTab.TabPages(i)
+            End If
+        Next
+        Return Nothing
+    End Function
+
     Private Sub PageTab_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles PageTab.MouseUp
         ' Clearing this stops further moves once the button is released.
         _draggedTab = Nothing

@@ -53,4 +53,27 @@ Partial Public Class Main
     End Function
 
 
+    ''' <summary>
+    ''' 競技結果システム（SQL Server）の SwimResult データベースへの接続文字列
+    ''' </summary>
+    Public Function SQL_ConnectionString(serverName As String) As String
+        Return "Data Source=" & serverName & ";Initial Catalog=SwimResult;Integrated Security=True;TrustServerCertificate=True;Connect Timeout=3"
+    End Function
+
+    ''' <summary>
+    ''' サーバーに接続できるか確認する
+    ''' </summary>
+    Public Function CheckServerConnection(serverName As String) As Boolean
+        If String.IsNullOrEmpty(serverName) Then Return False
+        Try
+            Using con As New SqlConnection(SQL_ConnectionString(serverName))
+                con.Open()
+                con.Close()
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
 End Class
