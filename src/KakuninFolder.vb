@@ -35,7 +35,7 @@ Public Class KakuninFolder
                 Dim SName As String
                 Dim L As Integer
                 'ファイル名を取り出す
-                L = f.LastIndexOf("\") + 1 '最後の"\"の位置を取得
+                L = f.LastIndexOfAny({"\"c, "/"c}) + 1 '最後の"\"（Monoでは"/"）の位置を取得
                 SName = f.Substring(L) '最後の\から始まる文字列を取り出す
                 '最後の.mp3（4文字）を削除する
                 SName = SName.Substring(0, SName.Length - 4)

@@ -81,10 +81,11 @@ Partial Public Class Main
             Dim List As cList
             For Each li In lst
                 List = New cList
-                ' The short name is the text after the last backslash minus its final 4
+                ' The short name is the text after the last backslash (or slash, as Mono lists
+                ' files) minus its final 4
                 ' characters, so "C:\m\song.mp3" becomes "song". This relies on every accepted
                 ' extension being four characters long.
-                Dim i As Integer = li.LastIndexOf("\") + 1
+                Dim i As Integer = li.LastIndexOfAny({"\"c, "/"c}) + 1
                 Dim shortName As String = li.Substring(i)
                 shortName = shortName.Substring(0, shortName.Length - 4)
                 List.FName = li
@@ -739,11 +740,17 @@ Partial Public Class Main
         Dim constr As New SqliteConnectionStringBuilder
         constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
 
-        ' PlayTime is typed as a date so that the format set on column 0 applies.
-        Dim dt As New DataTable
-        dt.Columns.Add("PlayTime", GetType(Date))
-        dt.Columns.Add("Title", GetType(String))
-        dt.Columns.Add("Filename", GetType(String))
+        ' PlayTime is typed as a date so that the format set on column 0 applies. The grid keeps
+        ' one table, refilled for each day, so the column styles set in Form1_Load stay.
+        Dim dt As DataTable = TryCast(DgvLog.DataSource, DataTable)
+        If dt Is Nothing Then
+            dt = New DataTable
+            dt.Columns.Add("PlayTime", GetType(Date))
+            dt.Columns.Add("Title", GetType(String))
+            dt.Columns.Add("Filename", GetType(String))
+            DgvLog.DataSource = dt
+        End If
+        dt.Clear()
 
         Using conn As New SqliteConnection(constr.ConnectionString)
             conn.Open()
@@ -752,8 +759,6 @@ Partial Public Class Main
                 FillDataTable(cmd, dt)
             End Using
         End Using
-
-        DgvLog.DataSource = dt
     End Sub
 
     Private Sub setMB()

@@ -526,29 +526,29 @@ sender As Object, e As StoppedEventArgs)
         My.Computer.FileSystem.CreateDirectory(sTo)
 
         If blnDir Then     '■フォルダごとコピーする
-            ' The name after the last backslash is kept. C:\a\b.mp3 gives b.mp3. With no
-            ' backslash, the index is 0 and the whole string is used.
-            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOf("\") + 1
+            ' The name after the last backslash (or slash, as dialogs under Mono give) is kept.
+            ' C:\a\b.mp3 gives b.mp3. With neither, the index is 0 and the whole string is used.
+            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOfAny({"\"c, "/"c}) + 1
             FName = OrgFileName.ToString().Substring(intLastDir)
             NewName = sTo & "\" & FName
             Try
                 My.Computer.FileSystem.CopyDirectory(OrgFileName, NewName)
             Catch ex As Exception
-                NewName = "Error"
+                FName = "Error"
             End Try
 
         Else   '■ファイル単体をコピーする
-            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOf("\") + 1
+            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOfAny({"\"c, "/"c}) + 1
             FName = OrgFileName.ToString().Substring(intLastDir)
             NewName = sTo & "\" & FName
             Try
                 My.Computer.FileSystem.CopyFile(OrgFileName, NewName)
             Catch ex As Exception
-                NewName = "Error"
+                FName = "Error"
             End Try
         End If
 
-        ' The bare name is returned, not the full destination path.
+        ' The bare name is returned, not the full destination path, or "Error" when the copy failed.
         Return FName
 
 

@@ -6,7 +6,7 @@ Public Class MusicButton
 
 
     Dim _FileName As String
-    Dim _Title As String
+    Dim _Title As String = "(未設定)"
 
     Dim _Vol As Integer
 

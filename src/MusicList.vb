@@ -40,8 +40,8 @@ Public Class MusicList
                     .Cells(0).Value = lngCnt
 
                     'タイトル
-                    Dim i As Integer = s.LastIndexOf("\") + 1
-                    ' With no backslash, -1 + 1 gives 0 and the whole path is kept; "C:\a\b.mp3"
+                    Dim i As Integer = s.LastIndexOfAny({"\"c, "/"c}) + 1
+                    ' With no backslash or slash, -1 + 1 gives 0 and the whole path is kept; "C:\a\b.mp3"
                     ' gives "b.mp3".
                     Dim sTitle As String = s.Substring(i)
                     .Cells(1).Value = sTitle

@@ -1,0 +1,248 @@
+Imports Microsoft.Data.Sqlite
+
+<Collection("Main")>
+Public Class MainWindowTests
+
+    Private ReadOnly F As MainFixture
+
+    Public Sub New(fixture As MainFixture)
+        F = fixture
+    End Sub
+
+    ''' <summary>
+    ''' Calls a control's protected On… method, as Windows Forms does for a user's input.
+    ''' </summary>
+    Private Shared Sub Raise(target As Control, method As String, e As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
+                                   Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
+    End Sub
+
+    Private Function Tile(name As String) As MusicButton
+        Return F.Main.PageTab.TabPages.Cast(Of TabPage).SelectMany(Function(p) p.Controls.OfType(Of FlowLayoutPanel)).
+            SelectMany(Function(p) p.Controls.OfType(Of MusicButton)).First(Function(b) b.Name = name)
+    End Function
+
+    Private Function DropFile(name As String, path As String) As MusicButton
+        Dim mb = Tile(name)
+        Raise(mb, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {path}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Return mb
+    End Function
+
+    ''' <summary>
+    ''' Rebuilds the tiles from the settings database, as the next start does.
+    ''' </summary>
+    Private Sub Reload()
+        F.Main.GetType().GetMethod("setMB", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F.Main, Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub StartShowsTilesClockAndLogWithTheSettingsDatabase()
+        F.Run(Sub()
+                  Assert.Equal(CInt(F.Main.NudNumOfButton.Value), F.Main.FLPA.Controls.OfType(Of MusicButton).Count())
+                  Assert.Equal(3, F.Main.DgvLog.Columns.Count)
+                  Assert.Equal("yyyy/MM/dd HH:mm:ss", F.Main.DgvLog.Columns(0).DefaultCellStyle.Format)
+              End Sub)
+        Dim first = F.Run(Function() F.Main.LblNow.Text)
+        Assert.Matches("^\d\d:\d\d:\d\d$", first)
+        Assert.True(F.WaitFor(Function() F.Main.LblNow.Text <> first, 3), "the clock does not tick")
+
+        Dim tables As New List(Of String)
+        Using conn As New SqliteConnection("Data Source=" & AppHelper.AppDir & "\Setting.sqlite3")
+            conn.Open()
+            Using cmd As New SqliteCommand("SELECT name FROM sqlite_master WHERE type = 'table'", conn), r = cmd.ExecuteReader()
+                While r.Read()
+                    tables.Add(r.GetString(0))
+                End While
+            End Using
+        End Using
+        Assert.Subset(New HashSet(Of String)(tables), New HashSet(Of String) From {"MbData", "TabName", "Log"})
+    End Sub
+
+    <Fact>
+    Public Sub InquiryButtonOpensAttention()
+        Dim seen As String = Nothing
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.HowToUse
+                  MainFixture.WhenShown(Function(x) TypeOf x Is Attention,
+                                        Sub(x)
+                                            seen = x.Text & "|" & CType(x, Attention).lblInfo.Text
+                                            CType(x, Attention).OK_Button.PerformClick()
+                                        End Sub)
+                  F.Main.Button2.PerformClick()
+              End Sub)
+        Assert.StartsWith("お問い合わせ|", seen)
+        Assert.Contains("架空スポーツ協会", seen)
+        Assert.Contains(My.Application.Info.Version.ToString(), seen)
+    End Sub
+
+    <Fact>
+    Public Sub SetteiRegistersAWavThatSurvivesARestartAndClearsIt()
+        Dim wav = MakeWav(0.5)
+        Dim shortName = IO.Path.GetFileNameWithoutExtension(wav)
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageB
+                  Dim mb = Tile("FLPB01")
+                  F.Main.OpenFileDialog1.FileName = wav
+                  MainFixture.WhenShown(Function(x) TypeOf x Is Erabu, Sub(x) CType(x, Erabu).BtnFile.PerformClick())
+                  ' The file dialog opens with the preset name; its Open button takes it.
+                  Dim openButton = Function(x As Form) x.Controls.Cast(Of Control).Flatten().OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
+                  MainFixture.WhenShown(Function(x) x IsNot F.Main AndAlso openButton(x) IsNot Nothing, Sub(x) openButton(x).PerformClick())
+                  mb.Settei.PerformClick()
+                  Assert.Equal(shortName, mb.StartButton.Text)
+                  Assert.Equal("WAV", mb.lblKind.Text)
+
+                  Reload()
+                  mb = Tile("FLPB01")
+                  Assert.Equal(shortName, mb.StartButton.Text)
+                  Assert.Equal(Color.AliceBlue, mb.StartButton.BackColor)
+
+                  MainFixture.WhenShown(Function(x) TypeOf x Is Erabu, Sub(x) CType(x, Erabu).BtnClear.PerformClick())
+                  mb.Settei.PerformClick()
+                  Reload()
+                  Assert.Equal("(未設定)", Tile("FLPB01").StartButton.Text)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickRenamesTheTabAndKeepsTheName()
+        Dim newName = "決勝 " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.Page3
+                  MainFixture.WhenShown(Function(x) x.Text = "New Page Title",
+                                        Sub(x)
+                                            Dim all = x.Controls.Cast(Of Control).Flatten()
+                                            all.OfType(Of TextBox).First().Text = newName
+                                                                                        all.OfType(Of Button).First(Function(b) b.Text.Contains("OK")).PerformClick()
+                                        End Sub)
+                  Raise(F.Main.PageTab, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0))
+                  Assert.Equal(newName, F.Main.Page3.Text)
+                  F.Main.Page3.Text = "Page3"
+                  F.Main.GetType().GetMethod("SetTabName", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F.Main, Nothing)
+                  Assert.Equal(newName, F.Main.Page3.Text)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DraggingATabMovesIt()
+        F.Run(Sub()
+                  Dim tabs = F.Main.PageTab
+                  tabs.SelectedIndex = 0
+                  Dim dragged = tabs.TabPages(0)
+                  Dim target = tabs.TabPages(2)
+                  Dim center = Function(i As Integer) New Point(tabs.GetTabRect(i).X + 5, tabs.GetTabRect(i).Y + 5)
+                  Raise(tabs, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, center(0).X, center(0).Y, 0))
+                  Raise(tabs, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, center(2).X, center(2).Y, 0))
+                  Raise(tabs, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, center(2).X, center(2).Y, 0))
+                  Assert.Same(dragged, tabs.TabPages(2))
+                  Assert.Same(target, tabs.TabPages(1))
+                  ' Moving over a tab with the button released does nothing.
+                  Raise(tabs, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, center(0).X, center(0).Y, 0))
+                  Assert.Same(dragged, tabs.TabPages(2))
+                  tabs.TabPages.Remove(dragged)
+                  tabs.TabPages.Insert(0, dragged)
+              End Sub)
+    End Sub
+
+    Private Sub Confirm()
+        MainFixture.WhenShown(Function(x) TypeOf x Is Kakunin, Sub(x) CType(x, Kakunin).OK_Button.PerformClick())
+    End Sub
+
+    Private Function StopAll() As Boolean
+        F.Run(Sub() F.Main.FadeOut.PerformClick())
+        Return F.WaitFor(Function() Not F.Main.MusicPlayer.IsPlaying AndAlso Not F.Main.MusicPlayerSub.IsPlaying)
+    End Function
+
+    <Fact>
+    Public Sub TilePlaysAfterConfirmCountsDownIsLoggedAndEndsByItself()
+        Dim mb As MusicButton = Nothing
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageC
+                  mb = DropFile("FLPC01", MakeWav(2.5))
+                  mb.Vol = 60
+                  Confirm()
+                  mb.StartButton.PerformClick()
+                  Assert.True(F.Main.MusicPlayer.IsPlaying)
+                  Assert.Equal(Color.GreenYellow, mb.StartButton.BackColor)
+                  Assert.Equal(60, F.Main.tbVolume.Value)
+                  F.Main.DtpLog.Value = Today.AddDays(-1)
+                  F.Main.DtpLog.Value = Today
+                  Dim last = F.Main.DgvLog.Rows(F.Main.DgvLog.Rows.Count - 1)
+                  Assert.Equal(mb.Title, last.Cells(1).Value)
+                  Assert.Equal(IO.Path.GetFileName(mb.FileNameFull.Replace("\", "/")), last.Cells(2).Value)
+              End Sub)
+        Assert.True(F.WaitFor(Function() mb.LblRest.Visible AndAlso mb.LblRest.Text = "00:01", 3))
+        Assert.True(F.WaitFor(Function() Not F.Main.MusicPlayer.IsPlaying AndAlso mb.StartButton.BackColor = Color.AliceBlue, 5))
+    End Sub
+
+    <Fact>
+    Public Sub SecondTileCrossfadesAndFadeOutResetsTheTiles()
+        Dim first As MusicButton = Nothing
+        Dim second As MusicButton = Nothing
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageC
+                  first = DropFile("FLPC02", MakeWav(20))
+                  second = DropFile("FLPC03", MakeWav(20))
+                  first.Vol = 40
+                  second.Vol = 40
+                  Confirm()
+                  first.StartButton.PerformClick()
+                  Confirm()
+                  second.StartButton.PerformClick()
+                  Assert.True(F.Main.MusicPlayerSub.IsPlaying)
+              End Sub)
+        Assert.True(F.WaitFor(Function() Not F.Main.MusicPlayer.IsPlaying AndAlso first.StartButton.BackColor = Color.AliceBlue))
+        Assert.Equal(Color.GreenYellow, F.Run(Function() second.StartButton.BackColor))
+        Assert.True(StopAll())
+        Assert.True(F.WaitFor(Function() second.StartButton.BackColor = Color.AliceBlue AndAlso F.Main.cmbAudioDevice.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub VolumeStepsByFiveAndAnnouncementDucksWhileHeld()
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageC
+                  Dim mb = DropFile("FLPC04", MakeWav(20))
+                  mb.Vol = 50
+                  Confirm()
+                  mb.StartButton.PerformClick()
+                  F.Main.btnVUp.PerformClick()
+                  Assert.Equal(55, F.Main.MusicPlayer.Volume)
+                  F.Main.btnVDown.PerformClick()
+                  F.Main.btnVDown.PerformClick()
+                  Assert.Equal(45, F.Main.MusicPlayer.Volume)
+                  Raise(F.Main.btnVolCut, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+              End Sub)
+        ' % Down 50 of the tile's level 50.
+        Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 25))
+        F.Run(Sub() Raise(F.Main.btnVolCut, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+        Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 50))
+        Assert.True(StopAll())
+    End Sub
+
+    <Fact>
+    Public Sub FolderTilePlaysItsFilesAndListsThem()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Move(MakeWav(20), IO.Path.Combine(folder, "a.wav"))
+        IO.File.Move(MakeWav(20), IO.Path.Combine(folder, "b.wav"))
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageC
+                  Dim mb = DropFile("FLPC05", folder)
+                  mb.Vol = 30
+                  MainFixture.WhenShown(Function(x) TypeOf x Is KakuninFolder, Sub(x) CType(x, KakuninFolder).OK_Button.PerformClick())
+                  mb.StartButton.PerformClick()
+                  Assert.True(F.Main.lbxMList.Visible)
+                  Assert.Equal({"a", "b"}, F.Main.lbxMList.Items.Cast(Of Main.cList).Select(Function(c) c.SName).OrderBy(Function(n) n))
+                  Assert.True(F.Main.MusicPlayer.IsPlaying Xor F.Main.MusicPlayerSub.IsPlaying)
+                  Assert.Equal(Color.GreenYellow, mb.StartButton.BackColor)
+              End Sub)
+        Assert.True(StopAll())
+    End Sub
+
+End Class
+
+Public Module ControlTree
+    <Runtime.CompilerServices.Extension>
+    Public Function Flatten(controls As IEnumerable(Of Control)) As IEnumerable(Of Control)
+        Return controls.SelectMany(Function(c) {c}.Concat(c.Controls.Cast(Of Control).Flatten()))
+    End Function
+End Module
