@@ -67,15 +67,17 @@ Namespace Global.MusicPlayerApp
 
         Public Sub Play(path As String)
             [Stop]()
-            Dim reader As WaveStream
+            Dim reader As WaveStream = Nothing
+            Dim stage As VolumeSampleProvider
             Try
                 reader = OpenReader(path)
+                stage = New VolumeSampleProvider(reader.ToSampleProvider()) With {.Volume = _volume / 100.0F}
             Catch ex As Exception
+                reader?.Dispose()
                 MessageBox.Show("ファイルを再生できません。" & vbCrLf & path & vbCrLf & ex.Message)
                 Exit Sub
             End Try
 
-            Dim stage As New VolumeSampleProvider(reader.ToSampleProvider()) With {.Volume = _volume / 100.0F}
             Dim capture As New SampleCaptureFftProvider(stage)
             AddHandler capture.FftCalculated, Sub(s, e) RaiseEvent FftCalculated(Me, e)
             SyncLock _lock

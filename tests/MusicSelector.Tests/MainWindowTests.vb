@@ -207,13 +207,19 @@ Public Class MainWindowTests
                   F.Main.btnVUp.PerformClick()
                   Assert.Equal(55, F.Main.MusicPlayer.Volume)
                   F.Main.btnVDown.PerformClick()
-                  F.Main.btnVDown.PerformClick()
+                  Raise(F.Main, "OnKeyUp", New KeyEventArgs(Keys.Down))
                   Assert.Equal(45, F.Main.MusicPlayer.Volume)
+                  Assert.Equal(45, F.Main.tbVolume.Value)
                   Raise(F.Main.btnVolCut, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
               End Sub)
         ' % Down 50 of the tile's level 50.
         Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 25))
         F.Run(Sub() Raise(F.Main.btnVolCut, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+        Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 50))
+        ' Space does the same while it is held.
+        F.Run(Sub() Raise(F.Main, "OnKeyDown", New KeyEventArgs(Keys.Space)))
+        Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 25))
+        F.Run(Sub() Raise(F.Main, "OnKeyUp", New KeyEventArgs(Keys.Space)))
         Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 50))
         Assert.True(StopAll())
     End Sub
