@@ -39,6 +39,7 @@ Public Class MainWindowTests
     Public Sub StartShowsTilesClockAndLogWithTheSettingsDatabase()
         F.Run(Sub()
                   Assert.Equal(CInt(F.Main.NudNumOfButton.Value), F.Main.FLPA.Controls.OfType(Of MusicButton).Count())
+                  Assert.Equal({"規定のデバイス", "Stand-in output (silent)"}, F.Main.cmbAudioDevice.Items.Cast(Of Object).Select(Function(d) d.ToString()))
                   Assert.Equal(3, F.Main.DgvLog.Columns.Count)
                   Assert.Equal("yyyy/MM/dd HH:mm:ss", F.Main.DgvLog.Columns(0).DefaultCellStyle.Format)
               End Sub)
