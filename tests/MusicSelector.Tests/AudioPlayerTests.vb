@@ -2,15 +2,6 @@ Imports NAudio.Wave
 
 Public Class AudioPlayerTests
 
-    Private Shared Function WaitUntil(condition As Func(Of Boolean), seconds As Double) As Boolean
-        Dim limit = Date.Now.AddSeconds(seconds)
-        Do Until condition()
-            If Date.Now > limit Then Return False
-            Thread.Sleep(20)
-        Loop
-        Return True
-    End Function
-
     <Fact>
     Public Sub WavPlaysAtRealPaceWithSpectrumAndEndsOnce()
         Dim engine As New WasapiExclusiveEngine
@@ -29,7 +20,7 @@ Public Class AudioPlayerTests
         Assert.InRange(player.CurrentPosition, 0.1, 0.9)
         Assert.True(spectra > 0)
 
-        Assert.True(WaitUntil(Function() stopped > 0, 3))
+        Assert.True(MainFixture.WaitUntil(Function() stopped > 0, 3))
         Thread.Sleep(200)
         Assert.Equal(1, stopped)
         Assert.False(player.IsPlaying)
@@ -50,7 +41,7 @@ Public Class AudioPlayerTests
         Thread.Sleep(300)
         Assert.Equal(0.0F, peak)
         player.Volume = 100
-        Assert.True(WaitUntil(Function() peak > 0.01F, 2))
+        Assert.True(MainFixture.WaitUntil(Function() peak > 0.01F, 2))
 
         player.Stop()
         Assert.False(player.IsPlaying)

@@ -32,10 +32,17 @@ Public Class MainFixture
     ''' Waits on the test thread until the condition, read on the UI thread, holds.
     ''' </summary>
     Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
+        Return WaitUntil(Function() Run(condition), seconds)
+    End Function
+
+    ''' <summary>
+    ''' Polls the condition on the calling thread until it holds or the time is up.
+    ''' </summary>
+    Public Shared Function WaitUntil(condition As Func(Of Boolean), seconds As Double) As Boolean
         Dim limit = Date.Now.AddSeconds(seconds)
-        Do Until Run(condition)
+        Do Until condition()
             If Date.Now > limit Then Return False
-            Thread.Sleep(50)
+            Thread.Sleep(20)
         Loop
         Return True
     End Function
