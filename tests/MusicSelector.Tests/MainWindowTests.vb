@@ -78,16 +78,23 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub SetteiRegistersAWavThatSurvivesARestartAndClearsIt()
-        Dim wav = MakeWav(0.5)
-        Dim shortName = IO.Path.GetFileNameWithoutExtension(wav)
+        ' The wav gets a folder of its own, so the file dialog has one entry to list.
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim wav = IO.Path.Combine(folder, "fanfare.wav")
+        IO.File.Move(MakeWav(0.5), wav)
+        Dim shortName = "fanfare"
         F.Run(Sub()
                   F.Main.PageTab.SelectedTab = F.Main.PageB
                   Dim mb = Tile("FLPB01")
+                  F.Main.OpenFileDialog1.InitialDirectory = folder
                   F.Main.OpenFileDialog1.FileName = wav
                   MainFixture.WhenShown(Function(x) TypeOf x Is Erabu, Sub(x) CType(x, Erabu).BtnFile.PerformClick())
-                  ' The file dialog opens with the preset name; its Open button takes it.
+                  ' The file dialog opens with the preset name; its Open button takes it once the
+                  ' dialog has listed the folder (Mono's dialog can hang if Open comes sooner).
                   Dim openButton = Function(x As Form) x.Controls.Cast(Of Control).Flatten().OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open")
-                  MainFixture.WhenShown(Function(x) x IsNot F.Main AndAlso openButton(x) IsNot Nothing, Sub(x) openButton(x).PerformClick())
+                  Dim listed = Function(x As Form) x.Controls.Cast(Of Control).Flatten().OfType(Of ListView).Any(Function(l) l.Items.Count > 0)
+                  MainFixture.WhenShown(Function(x) x IsNot F.Main AndAlso openButton(x) IsNot Nothing AndAlso listed(x), Sub(x) openButton(x).PerformClick())
                   mb.Settei.PerformClick()
                   Assert.Equal(shortName, mb.StartButton.Text)
                   Assert.Equal("WAV", mb.lblKind.Text)
