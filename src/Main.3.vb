@@ -761,6 +761,75 @@ Partial Public Class Main
         End Using
     End Sub
 
+    ''' <summary>
+    ''' タブを開いたときに、その後の再生も含めて選んだ日の履歴を表示し直す
+    ''' </summary>
+    Private Sub Log_Enter(sender As Object, e As EventArgs) Handles Log.Enter
+        DtpLog_ValueChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' 再生履歴を全消去する
+    ''' </summary>
+    Private Sub BtnDelete_Click(sender As Object, e As EventArgs) Handles BtnDelete.Click
+        If MessageBox.Show("再生履歴をすべて消去します。よろしいですか？", "全消去", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
+            Exit Sub
+        End If
+
+        Dim constr As New SqliteConnectionStringBuilder
+        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+
+        Using conn As New SqliteConnection(constr.ConnectionString)
+            conn.Open()
+            Using cmd As New SqliteCommand("DELETE FROM Log", conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+
+        DtpLog_ValueChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' 表示中の再生履歴を見出し付きでCSVファイル（UTF-8）に書き出す
+    ''' </summary>
+    Private Sub BtnCSV_Click(sender As Object, e As EventArgs) Handles BtnCSV.Click
+        Using sfd As New SaveFileDialog
+            sfd.FileName = "Log_" & DtpLog.Value.ToString("yyyyMMdd") & ".csv"
+            sfd.Filter = "CSVファイル (*.csv)|*.csv"
+            If sfd.ShowDialog() <> DialogResult.OK Then Exit Sub
+
+            ' Every field is quoted, so titles with commas or quotes stay one field. Each value is
+            ' written as the grid shows it.
+            Dim quote = Function(s As String) """" & s.Replace("""", """""") & """"
+            Dim lines As New List(Of String)
+            lines.Add(String.Join(",", DgvLog.Columns.Cast(Of DataGridViewColumn).Select(Function(c) quote(c.HeaderText))))
+            For Each row As DataGridViewRow In DgvLog.Rows
+                If row.IsNewRow Then Continue For
+                lines.Add(String.Join(",", row.Cells.Cast(Of DataGridViewCell).Select(Function(c) quote(CStr(c.FormattedValue)))))
+            Next
+            System.IO.File.WriteAllLines(sfd.FileName, lines, System.Text.Encoding.UTF8)
+        End Using
+    End Sub
+
+    Private Sub NudNumOfButton_ValueChanged(sender As Object, e As EventArgs) Handles NudNumOfButton.ValueChanged
+        ' Form1_Load sets the value from the setting itself.
+        If _isLoading Then Exit Sub
+        My.Settings.NumberOfButton = CInt(NudNumOfButton.Value)
+    End Sub
+
+    ''' <summary>
+    ''' 終了時にタブの並び順を保存し、オーディオエンジンを止める
+    ''' </summary>
+    Private Sub Main_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Dim order As New System.Collections.Specialized.StringCollection
+        For Each tp As TabPage In PageTab.TabPages
+            order.Add(tp.Name)
+        Next
+        My.Settings.TabOrder = order
+
+        _audioEngine?.StopEngine()
+    End Sub
+
     Private Sub setMB()
         '状態：読込済
         Dim FlmColl As New List(Of FlowLayoutPanel)

@@ -890,4 +890,54 @@ sender As Object, e As StoppedEventArgs)
 
     End Sub
 
+    Private Sub BtnSec_Click(sender As Object, e As EventArgs) Handles BtnSec.Click
+
+        If My.Computer.Keyboard.ShiftKeyDown = True Then
+            ' As with BtnMin, 5 seconds come off only while at least 5 seconds remain.
+            If TimerCountDown >= New TimeSpan(0, 0, 5) Then
+                TimerCountDown -= New TimeSpan(0, 0, 5)
+            End If
+        Else
+            TimerCountDown += New TimeSpan(0, 0, 5)
+        End If
+
+        LblTimer2.ForeColor = Color.Black
+        LblTimer2.BackColor = Color.Transparent
+        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
+
+    End Sub
+
+    ''' <summary>
+    ''' カウントダウンの開始、動いている間に押すと停止
+    ''' </summary>
+    Private Sub BtnStartTimer_Click(sender As Object, e As EventArgs) Handles BtnStartTimer.Click
+        TmrCD.Enabled = Not TmrCD.Enabled
+    End Sub
+
+    Private Sub TmrCD_Tick(sender As Object, e As EventArgs) Handles TmrCD.Tick
+
+        If TimerCountDown > New TimeSpan(0) Then
+            TimerCountDown -= New TimeSpan(0, 0, 1)
+        End If
+        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
+
+        ' At zero the countdown stops and shows the overdue colours of LblDiff1.
+        If TimerCountDown <= New TimeSpan(0) Then
+            TmrCD.Stop()
+            LblTimer2.ForeColor = Color.White
+            LblTimer2.BackColor = Color.Red
+        End If
+
+    End Sub
+
+    Private Sub BtnReset_Click(sender As Object, e As EventArgs) Handles BtnReset.Click
+
+        TmrCD.Stop()
+        TimerCountDown = New TimeSpan(0)
+        LblTimer2.ForeColor = Color.Black
+        LblTimer2.BackColor = Color.Transparent
+        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
+
+    End Sub
+
 End Class

@@ -12,7 +12,7 @@ Public Class MainWindowTests
     ''' <summary>
     ''' Calls a control's protected On… method, as Windows Forms does for a user's input.
     ''' </summary>
-    Private Shared Sub Raise(target As Control, method As String, e As EventArgs)
+    Private Shared Sub Raise(target As Object, method As String, e As EventArgs)
         target.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
                                    Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
@@ -250,6 +250,179 @@ Public Class MainWindowTests
                   Assert.Equal(Color.GreenYellow, mb.StartButton.BackColor)
               End Sub)
         Assert.True(StopAll())
+    End Sub
+
+    ''' <summary>
+    ''' Holds Shift down for the program's My.Computer.Keyboard, as Mono's X11 keyboard state
+    ''' records a pressed key.
+    ''' </summary>
+    Private Shared Sub HoldShift(down As Boolean)
+        Dim x11 = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim keyboard = x11.GetField("Keyboard", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim table = CType(keyboard.GetType().GetField("key_state_table", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(keyboard), Byte())
+        table(Keys.ShiftKey) = If(down, CByte(&H80), CByte(0))
+    End Sub
+
+    Private Sub Tick(times As Integer)
+        For i = 1 To times
+            Raise(F.Main.TmrCD, "OnTick", EventArgs.Empty)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CountdownAddsStartsStopsAndResets()
+        F.Run(Sub()
+                  F.Main.BtnReset.PerformClick()
+                  F.Main.BtnMin.PerformClick()
+                  F.Main.BtnMin.PerformClick()
+                  F.Main.BtnSec.PerformClick()
+                  Assert.Equal("02:05", F.Main.LblTimer2.Text)
+                  F.Main.BtnStartTimer.PerformClick()
+                  Assert.True(F.Main.TmrCD.Enabled)
+                  Tick(1)
+                  Assert.Equal("02:04", F.Main.LblTimer2.Text)
+                  F.Main.BtnStartTimer.PerformClick()
+                  Assert.False(F.Main.TmrCD.Enabled)
+                  F.Main.BtnReset.PerformClick()
+                  Assert.Equal("00:00", F.Main.LblTimer2.Text)
+                  Assert.False(F.Main.TmrCD.Enabled)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ShiftTakesTimeOffOnlyWhileEnoughIsLeft()
+        F.Run(Sub()
+                  F.Main.BtnReset.PerformClick()
+                  F.Main.BtnSec.PerformClick()
+                  F.Main.BtnSec.PerformClick()
+                  HoldShift(True)
+                  Try
+                      F.Main.BtnMin.PerformClick()
+                      Assert.Equal("00:10", F.Main.LblTimer2.Text)
+                      F.Main.BtnSec.PerformClick()
+                      F.Main.BtnSec.PerformClick()
+                      F.Main.BtnSec.PerformClick()
+                      Assert.Equal("00:00", F.Main.LblTimer2.Text)
+                  Finally
+                      HoldShift(False)
+                  End Try
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CountdownStopsAtZeroInWhiteOnRed()
+        F.Run(Sub()
+                  F.Main.BtnReset.PerformClick()
+                  F.Main.BtnSec.PerformClick()
+                  F.Main.BtnStartTimer.PerformClick()
+                  Tick(4)
+                  Assert.Equal("00:01", F.Main.LblTimer2.Text)
+                  Assert.Equal(Color.Black, F.Main.LblTimer2.ForeColor)
+                  Tick(1)
+                  Assert.Equal("00:00", F.Main.LblTimer2.Text)
+                  Assert.False(F.Main.TmrCD.Enabled)
+                  Assert.Equal(Color.White, F.Main.LblTimer2.ForeColor)
+                  Assert.Equal(Color.Red, F.Main.LblTimer2.BackColor)
+                  F.Main.BtnReset.PerformClick()
+              End Sub)
+    End Sub
+
+    Private Shared Sub AddLogRow(title As String)
+        Using conn As New SqliteConnection("Data Source=" & AppHelper.AppDir & "\Setting.sqlite3")
+            conn.Open()
+            Using cmd As New SqliteCommand("INSERT INTO Log VALUES (@PlayTime, @Title, 'x.wav')", conn)
+                cmd.Parameters.AddWithValue("@PlayTime", Now.ToString("yyyy-MM-dd HH:mm:ss"))
+                cmd.Parameters.AddWithValue("@Title", title)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function LogCount() As Long
+        Using conn As New SqliteConnection("Data Source=" & AppHelper.AppDir & "\Setting.sqlite3")
+            conn.Open()
+            Using cmd As New SqliteCommand("SELECT COUNT(*) FROM Log", conn)
+                Return CLng(cmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    Private Shared Sub AnswerMessage(button As String)
+        MainFixture.WhenShown(Function(x) x.Text = "全消去",
+                              Sub(x) x.Controls.Cast(Of Control).Flatten().OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub LogTabShowsNewPlaysAndDeleteEmptiesItAfterTheQuestion()
+        Dim title = "log " & Guid.NewGuid().ToString("N")
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageA
+                  F.Main.DtpLog.Value = Today
+                  AddLogRow(title)
+                  F.Main.PageTab.SelectedTab = F.Main.Log
+                  Raise(F.Main.Log, "OnEnter", EventArgs.Empty)
+                  Assert.Contains(title, F.Main.DgvLog.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+
+                  AnswerMessage("No")
+                  F.Main.BtnDelete.PerformClick()
+                  Assert.NotEqual(0L, LogCount())
+                  AnswerMessage("Yes")
+                  F.Main.BtnDelete.PerformClick()
+                  Assert.Equal(0L, LogCount())
+                  Assert.Equal(0, F.Main.DgvLog.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CsvHoldsTheHeaderAndOneLinePerShownRow()
+        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
+        Dim shown As New List(Of String)
+        F.Run(Sub()
+                  AddLogRow("Fanfare, ""A""")
+                  AddLogRow("入場")
+                  F.Main.PageTab.SelectedTab = F.Main.Log
+                  F.Main.DtpLog.Value = Today.AddDays(-1)
+                  F.Main.DtpLog.Value = Today
+                  For Each r As DataGridViewRow In F.Main.DgvLog.Rows
+                      If Not r.IsNewRow Then shown.Add(CStr(r.Cells(0).FormattedValue))
+                  Next
+                  Dim all = Function(x As Form) x.Controls.Cast(Of Control).Flatten()
+                  MainFixture.WhenShown(Function(x) all(x).OfType(Of Button).Any(Function(b) b.Text = "Save"),
+                                        Sub(x)
+                                            Dim name = all(x).OfType(Of ComboBox).First(Function(c) c.Text.StartsWith("Log_"))
+                                            Assert.Equal("Log_" & Today.ToString("yyyyMMdd") & ".csv", name.Text)
+                                            name.Text = csv
+                                            all(x).OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                        End Sub)
+                  F.Main.BtnCSV.PerformClick()
+              End Sub)
+        Dim lines = IO.File.ReadAllLines(csv, Text.Encoding.UTF8)
+        Assert.Equal(shown.Count + 1, lines.Length)
+        Assert.Equal("""PlayTime"",""Title"",""Filename""", lines(0))
+        Assert.StartsWith("""" & shown(0) & """,", lines(1))
+        Assert.Contains("""" & shown.Last() & """,""入場"",""x.wav""", lines.Last())
+        Assert.Contains(",""Fanfare, """"A"""""",", lines(lines.Length - 2))
+    End Sub
+
+    <Fact>
+    Public Sub TileCountAndTabOrderAreStoredForTheNextStart()
+        Dim settings = Global.MusicSelector.My.MySettings.Default
+        F.Run(Sub()
+                  Dim before = F.Main.NudNumOfButton.Value
+                  F.Main.NudNumOfButton.Value = before + 1
+                  Assert.Equal(CInt(before + 1), settings.NumberOfButton)
+                  F.Main.NudNumOfButton.Value = before
+
+                  Dim tabs = F.Main.PageTab.TabPages
+                  Dim moved = tabs(0)
+                  tabs.Remove(moved)
+                  tabs.Add(moved)
+                  Raise(F.Main, "OnFormClosing", New FormClosingEventArgs(CloseReason.UserClosing, False))
+                  Assert.Equal(tabs.Cast(Of TabPage).Select(Function(t) t.Name), settings.TabOrder.Cast(Of String))
+                  Assert.Equal(moved.Name, settings.TabOrder(settings.TabOrder.Count - 1))
+                  tabs.Remove(moved)
+                  tabs.Insert(0, moved)
+              End Sub)
     End Sub
 
 End Class
