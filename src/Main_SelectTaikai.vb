@@ -15,9 +15,12 @@ Public Class Main_SelectTaikai
         'サーバー接続チェック
         If Main.CheckServerConnection(My.Settings.V6Servername) = False Then
             ' If the saved server cannot be reached, the operator picks another before the list is
-            ' read.
+            ' read. Closed without confirming one, this dialog closes as cancelled.
             With New Main_ServerSelect
-                .ShowDialog()
+                If .ShowDialog() <> DialogResult.OK Then
+                    Me.DialogResult = DialogResult.Cancel
+                    Exit Sub
+                End If
             End With
         End If
 
