@@ -868,41 +868,27 @@ sender As Object, e As StoppedEventArgs)
 
     End Sub
 
-    Private Sub BtnMin_Click(sender As Object, e As EventArgs) Handles BtnMin.Click
+    Private Sub BtnMin_Click(sender As Object, e As EventArgs) Handles BtnMin.Click, BtnSec.Click
+
+        ' BtnMin steps by a minute, BtnSec by 5 seconds.
+        Dim stepTime As TimeSpan = If(sender Is BtnSec, New TimeSpan(0, 0, 5), New TimeSpan(0, 1, 0))
 
         If My.Computer.Keyboard.ShiftKeyDown = True Then
-            ' With Shift held, a minute is removed only if at least one minute remains, so the
+            ' With Shift held, a step is removed only if at least one step remains, so the
             ' countdown never goes negative.
-            If TimerCountDown >= New TimeSpan(0, 1, 0) Then
-                TimerCountDown -= New TimeSpan(0, 1, 0)
+            If TimerCountDown >= stepTime Then
+                TimerCountDown -= stepTime
 
             End If
 
         Else
-            TimerCountDown += New TimeSpan(0, 1, 0)
+            TimerCountDown += stepTime
 
         End If
 
         LblTimer2.ForeColor = Color.Black
         LblTimer2.BackColor = Color.Transparent
         ' "mm" is the minutes component only, so 61 minutes displays as 01:00.
-        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
-
-    End Sub
-
-    Private Sub BtnSec_Click(sender As Object, e As EventArgs) Handles BtnSec.Click
-
-        If My.Computer.Keyboard.ShiftKeyDown = True Then
-            ' As with BtnMin, 5 seconds come off only while at least 5 seconds remain.
-            If TimerCountDown >= New TimeSpan(0, 0, 5) Then
-                TimerCountDown -= New TimeSpan(0, 0, 5)
-            End If
-        Else
-            TimerCountDown += New TimeSpan(0, 0, 5)
-        End If
-
-        LblTimer2.ForeColor = Color.Black
-        LblTimer2.BackColor = Color.Transparent
         LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
 
     End Sub
