@@ -79,10 +79,8 @@ Public Class MainWindowTests
     <Fact>
     Public Sub SetteiRegistersAWavThatSurvivesARestartAndClearsIt()
         ' The wav gets a folder of its own, so the file dialog has one entry to list.
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
+        Dim folder = MakeWavFolder(0.5, "fanfare.wav")
         Dim wav = IO.Path.Combine(folder, "fanfare.wav")
-        IO.File.Move(MakeWav(0.5), wav)
         Dim shortName = "fanfare"
         F.Run(Sub()
                   F.Main.PageTab.SelectedTab = F.Main.PageB
@@ -111,17 +109,24 @@ Public Class MainWindowTests
               End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Types the text into the next InputBox with that caption and presses OK.
+    ''' </summary>
+    Private Shared Sub AnswerInput(caption As String, text As String)
+        MainFixture.WhenShown(Function(x) x.Text = caption,
+                              Sub(x)
+                                  Dim all = x.Controls.Cast(Of Control).Flatten()
+                                  all.OfType(Of TextBox).First().Text = text
+                                  all.OfType(Of Button).First(Function(b) b.Text.Contains("OK")).PerformClick()
+                              End Sub)
+    End Sub
+
     <Fact>
     Public Sub DoubleClickRenamesTheTabAndKeepsTheName()
         Dim newName = "決勝 " & Guid.NewGuid().ToString("N").Substring(0, 6)
         F.Run(Sub()
                   F.Main.PageTab.SelectedTab = F.Main.Page3
-                  MainFixture.WhenShown(Function(x) x.Text = "New Page Title",
-                                        Sub(x)
-                                            Dim all = x.Controls.Cast(Of Control).Flatten()
-                                            all.OfType(Of TextBox).First().Text = newName
-                                                                                        all.OfType(Of Button).First(Function(b) b.Text.Contains("OK")).PerformClick()
-                                        End Sub)
+                  AnswerInput("New Page Title", newName)
                   Raise(F.Main.PageTab, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0))
                   Assert.Equal(newName, F.Main.Page3.Text)
                   F.Main.Page3.Text = "Page3"
@@ -234,13 +239,11 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub FolderTilePlaysItsFilesAndListsThem()
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(folder)
-        IO.File.Move(MakeWav(20), IO.Path.Combine(folder, "a.wav"))
-        IO.File.Move(MakeWav(20), IO.Path.Combine(folder, "b.wav"))
+        Dim folder = MakeWavFolder(1.5, "a.wav", "b.wav")
+        Dim mb As MusicButton = Nothing
         F.Run(Sub()
                   F.Main.PageTab.SelectedTab = F.Main.PageC
-                  Dim mb = DropFile("FLPC05", folder)
+                  mb = DropFile("FLPC05", folder)
                   mb.Vol = 30
                   MainFixture.WhenShown(Function(x) TypeOf x Is KakuninFolder, Sub(x) CType(x, KakuninFolder).OK_Button.PerformClick())
                   mb.StartButton.PerformClick()
@@ -249,7 +252,116 @@ Public Class MainWindowTests
                   Assert.True(F.Main.MusicPlayer.IsPlaying Xor F.Main.MusicPlayerSub.IsPlaying)
                   Assert.Equal(Color.GreenYellow, mb.StartButton.BackColor)
               End Sub)
-        Assert.True(StopAll())
+        ' A track under 60 s ends by itself without the list moving on; the tile rests again.
+        Assert.True(F.WaitFor(Function() F.Main.cmbAudioDevice.Enabled, 5))
+        Assert.Equal(Color.SkyBlue, F.Run(Function() mb.StartButton.BackColor))
+    End Sub
+
+    Private Sub ClearTile(name As String)
+        MainFixture.WhenShown(Function(x) TypeOf x Is Erabu, Sub(x) CType(x, Erabu).BtnClear.PerformClick())
+        Tile(name).Settei.PerformClick()
+    End Sub
+
+    Private Shared Sub DropTile(source As MusicButton, target As MusicButton)
+        Raise(target, "OnDragDrop", New DragEventArgs(New DataObject(source), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+    End Sub
+
+    <Fact>
+    Public Sub DroppingATileOnAnotherSwapsThemAndTheSwapHolds()
+        Dim folder = MakeWavFolder(0.5, "a.wav")
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageD
+                  For Each name In {"FLPD01", "FLPD02", "FLPD03"}
+                      ClearTile(name)
+                  Next
+                  Dim fileTile = DropFile("FLPD01", MakeWav(0.5))
+                  Dim wav = IO.Path.GetFileName(fileTile.FileNameFull.Replace("\", "/"))
+                  fileTile.Title = "入場"
+                  fileTile.Vol = 70
+                  F.Main.MBDataUpdate(fileTile)
+                  Dim folderTile = DropFile("FLPD02", folder)
+                  folderTile.Title = "表彰"
+                  folderTile.Vol = 40
+                  F.Main.MBDataUpdate(folderTile)
+
+                  DropTile(fileTile, folderTile)
+                  For pass = 1 To 2
+                      Dim d1 = Tile("FLPD01"), d2 = Tile("FLPD02")
+                      Assert.Equal(("表彰", 40, Color.SkyBlue), (d1.Title, d1.Vol, d1.StartButton.BackColor))
+                      Assert.True(IO.File.Exists(IO.Path.Combine(d1.FileNameFull.Replace("\", "/"), "a.wav")))
+                      Assert.Equal(("入場", 70, Color.AliceBlue), (d2.Title, d2.Vol, d2.StartButton.BackColor))
+                      Assert.Equal(wav, IO.Path.GetFileName(d2.FileNameFull.Replace("\", "/")))
+                      Assert.True(IO.File.Exists(d2.FileNameFull.Replace("\", "/")))
+                      Reload()
+                  Next
+
+                  DropTile(Tile("FLPD02"), Tile("FLPD03"))
+                  Reload()
+                  Assert.Equal("(未設定)", Tile("FLPD02").StartButton.Text)
+                  Assert.Equal(Color.Red, Tile("FLPD02").StartButton.BackColor)
+                  Assert.Equal(("入場", wav), (Tile("FLPD03").Title, IO.Path.GetFileName(Tile("FLPD03").FileNameFull.Replace("\", "/"))))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AlarmButtonsMoveTheStartTimeAndTheTimeLeftTakesItsColour()
+        F.Run(Sub()
+                  F.Main.LblT1S.Text = "12:00:00"
+                  For Each pair In {(F.Main.BtnT1PPP, "12:10:00"), (F.Main.BtnT1PP, "12:11:00"), (F.Main.BtnT1P, "12:11:05"),
+                                    (F.Main.BtnT1M, "12:11:00"), (F.Main.BtnT1MM, "12:10:00"), (F.Main.BtnT1MMM, "12:00:00")}
+                      pair.Item1.PerformClick()
+                      Assert.Equal(pair.Item2, F.Main.LblT1S.Text)
+                  Next
+
+                  F.Main.LblT1S.Text = Now.AddSeconds(-5).ToString("HH:mm:ss")
+                  F.Main.BtnT1M.PerformClick()
+                  Assert.Equal((Color.White, Color.Red), (F.Main.LblDiff1.ForeColor, F.Main.LblDiff1.BackColor))
+                  F.Main.LblT1S.Text = Now.AddSeconds(85).ToString("HH:mm:ss")
+                  F.Main.BtnT1P.PerformClick()
+                  Assert.Matches("^00:01:3[01]$", F.Main.LblDiff1.Text)
+                  Assert.Equal((Color.Orange, Color.Transparent), (F.Main.LblDiff1.ForeColor, F.Main.LblDiff1.BackColor))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ColourPatternAndTimerAreaAreSetOnTheSettingsTab()
+        Dim settings = Global.MusicSelector.My.MySettings.Default
+        F.Run(Sub()
+                  Dim tabs = F.Main.PageTab
+                  tabs.SelectedTab = F.Main.HowToUse
+                  Dim before = F.Main.Controls.Cast(Of Control).Flatten().OfType(Of RadioButton).First(Function(r) r.Checked)
+                  F.Main.RdColorPaternC.Checked = True
+                  Assert.Equal("C", settings.ColorPattern)
+                  Assert.Equal(ColorTranslator.FromHtml("#01CBFE"), tabs.TabPages(0).BackColor)
+                  Assert.Equal(ColorTranslator.FromHtml("#66E1FE"), tabs.TabPages(1).BackColor)
+                  before.Checked = True
+
+                  F.Main.CbxTimer.Checked = True
+                  Dim height = tabs.Height
+                  F.Main.CbxTimer.Checked = False
+                  Assert.False(settings.UseTimer)
+                  Assert.Equal((3, height + 126), (tabs.Top, tabs.Height))
+                  F.Main.CbxTimer.Checked = True
+                  Assert.True(settings.UseTimer)
+                  Assert.Equal((129, height), (tabs.Top, tabs.Height))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnATileTitleRenamesItAndAnEmptyAnswerKeepsIt()
+        Dim title = "招集 " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        F.Run(Sub()
+                  F.Main.PageTab.SelectedTab = F.Main.PageD
+                  AnswerInput("New Music Title", title)
+                  Raise(Tile("FLPD04").lblTitle, "OnDoubleClick", EventArgs.Empty)
+                  Assert.Equal(title, Tile("FLPD04").Title)
+                  Reload()
+                  Assert.Equal(title, Tile("FLPD04").lblTitle.Text)
+                  AnswerInput("New Music Title", "")
+                  Raise(Tile("FLPD04").lblTitle, "OnDoubleClick", EventArgs.Empty)
+                  Reload()
+                  Assert.Equal(title, Tile("FLPD04").Title)
+              End Sub)
     End Sub
 
     ''' <summary>

@@ -23,4 +23,16 @@ Public Module TestAudio
         Return path
     End Function
 
+    ''' <summary>
+    ''' A new temporary folder holding such a tone under each of the names.
+    ''' </summary>
+    Public Function MakeWavFolder(seconds As Double, ParamArray names As String()) As String
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        For Each name In names
+            IO.File.Move(MakeWav(seconds), IO.Path.Combine(folder, name))
+        Next
+        Return folder
+    End Function
+
 End Module
