@@ -111,6 +111,8 @@ Partial Public Class Main
 
     Private Sub ClearFolderPlaybackState()
 
+        ' The folder tile drops its now-playing color, which HyoujiReset kept while it was set.
+        playMbFol?.ResetColor()
         playMbFol = Nothing
         LastMusic = String.Empty
 
@@ -204,8 +206,6 @@ Partial Public Class Main
         If MusicPlayerSub.IsPlaying Then Exit Sub
 
         ClearFolderPlaybackState()
-        ' The folder tile drops its now-playing color once playMbFol is cleared.
-        HyoujiReset()
         _audioEngine?.StopEngine()
         ' Device selection is re-enabled only after both players have stopped.
         cmbAudioDevice.Enabled = True

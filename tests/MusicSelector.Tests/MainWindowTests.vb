@@ -181,7 +181,7 @@ Public Class MainWindowTests
                   F.Main.DtpLog.Value = Today
                   Dim last = F.Main.DgvLog.Rows(F.Main.DgvLog.Rows.Count - 1)
                   Assert.Equal(mb.Title, last.Cells(1).Value)
-                  Assert.Equal(IO.Path.GetFileName(mb.FileNameFull.Replace("\", "/")), last.Cells(2).Value)
+                  Assert.Equal(IO.Path.GetFileName(PathOf(mb)), last.Cells(2).Value)
               End Sub)
         Assert.True(F.WaitFor(Function() mb.LblRest.Visible AndAlso mb.LblRest.Text = "00:01", 3))
         Assert.True(F.WaitFor(Function() Not F.Main.MusicPlayer.IsPlaying AndAlso mb.StartButton.BackColor = Color.AliceBlue, 5))
@@ -262,6 +262,13 @@ Public Class MainWindowTests
         Tile(name).Settei.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' The tile's stored path with the separators of this machine.
+    ''' </summary>
+    Private Shared Function PathOf(mb As MusicButton) As String
+        Return mb.FileNameFull.Replace("\", "/")
+    End Function
+
     Private Shared Sub DropTile(source As MusicButton, target As MusicButton)
         Raise(target, "OnDragDrop", New DragEventArgs(New DataObject(source), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
     End Sub
@@ -275,7 +282,7 @@ Public Class MainWindowTests
                       ClearTile(name)
                   Next
                   Dim fileTile = DropFile("FLPD01", MakeWav(0.5))
-                  Dim wav = IO.Path.GetFileName(fileTile.FileNameFull.Replace("\", "/"))
+                  Dim wav = IO.Path.GetFileName(PathOf(fileTile))
                   fileTile.Title = "入場"
                   fileTile.Vol = 70
                   F.Main.MBDataUpdate(fileTile)
@@ -288,10 +295,10 @@ Public Class MainWindowTests
                   For pass = 1 To 2
                       Dim d1 = Tile("FLPD01"), d2 = Tile("FLPD02")
                       Assert.Equal(("表彰", 40, Color.SkyBlue), (d1.Title, d1.Vol, d1.StartButton.BackColor))
-                      Assert.True(IO.File.Exists(IO.Path.Combine(d1.FileNameFull.Replace("\", "/"), "a.wav")))
+                      Assert.True(IO.File.Exists(IO.Path.Combine(PathOf(d1), "a.wav")))
                       Assert.Equal(("入場", 70, Color.AliceBlue), (d2.Title, d2.Vol, d2.StartButton.BackColor))
-                      Assert.Equal(wav, IO.Path.GetFileName(d2.FileNameFull.Replace("\", "/")))
-                      Assert.True(IO.File.Exists(d2.FileNameFull.Replace("\", "/")))
+                      Assert.Equal(wav, IO.Path.GetFileName(PathOf(d2)))
+                      Assert.True(IO.File.Exists(PathOf(d2)))
                       Reload()
                   Next
 
@@ -299,7 +306,7 @@ Public Class MainWindowTests
                   Reload()
                   Assert.Equal("(未設定)", Tile("FLPD02").StartButton.Text)
                   Assert.Equal(Color.Red, Tile("FLPD02").StartButton.BackColor)
-                  Assert.Equal(("入場", wav), (Tile("FLPD03").Title, IO.Path.GetFileName(Tile("FLPD03").FileNameFull.Replace("\", "/"))))
+                  Assert.Equal(("入場", wav), (Tile("FLPD03").Title, IO.Path.GetFileName(PathOf(Tile("FLPD03")))))
               End Sub)
     End Sub
 
