@@ -73,8 +73,11 @@ Partial Public Class Main
                     MediaP = MusicPlayerSub
                     intPlayVol = MB.Vol
                     TmrRestSub.Enabled = True
+                    tbVolume.Value = MB.Vol
 
                 End If
+                ' Only a track that starts is logged.
+                WriteLog(MB)
 
             Else
 

@@ -13,10 +13,6 @@ Partial Public Class Main
     ''' </summary>
     Private Sub PlayDir(MB As MusicButton)
 
-        lblTitle.Text = MB.Title
-        lblSelected.Text = MB.NameShort
-        TimerChange.Enabled = False
-
         Dim rndm As New Random
         Dim fName As String
         Dim lst As New List(Of String)
@@ -35,8 +31,7 @@ Partial Public Class Main
             End If
         Next
 
-        ' An empty result ends here before the dialog opens. TimerChange has already been disabled
-        ' above.
+        ' An empty result ends here before the dialog opens, and what is playing is left as it is.
         If lst.Count = 0 Then
             MessageBox.Show("このフォルダには演奏できるファイルが存在しません！！！")
             Exit Sub
@@ -50,6 +45,9 @@ Partial Public Class Main
                 Exit Sub
             End If
             selectedMusicIndex = KFol.SelectedMusicIndex
+            lblTitle.Text = MB.Title
+            lblSelected.Text = MB.NameShort
+            TimerChange.Enabled = False
 
 
             ' A SelectedMusicIndex of -1 means shuffle. This is a Fisher–Yates pass: for each i
@@ -153,6 +151,7 @@ Partial Public Class Main
             ' The path is remembered so that the next shuffle of a folder does not start with this
             ' same track.
             LastMusic = lst(lbxMList.SelectedIndex)
+            WriteLog(MB)
 
         End Using
     End Sub
@@ -180,9 +179,8 @@ Partial Public Class Main
             FileName.EndsWith(".wav") Then
 
             If My.Computer.FileSystem.FileExists(MB.FileNameFull) = True Then
+                ' PlayMusic and PlayDir write the log once the track starts.
                 PlayMusic(MB)
-                ' The log is written only when the file or folder exists.
-                WriteLog(MB)
 
             Else
                 MessageBox.Show("ファイルが存在しません。" & vbCrLf &
@@ -192,7 +190,6 @@ Partial Public Class Main
 
             If My.Computer.FileSystem.DirectoryExists(MB.FileNameFull) = True Then
                 PlayDir(MB)
-                WriteLog(MB)
 
             Else
                 MessageBox.Show("フォルダが存在しません。" & vbCrLf &
@@ -239,13 +236,14 @@ Partial Public Class Main
 
         ' Below volume 10 the step is 1. Otherwise the step is tbFade.Value × 0.5, rounded by
         ' CInt. With a fade value of 5, volume 50 goes to 47.5, which rounds to 48, and then 45.5
-        ' rounds to 46. A higher fade value fades faster.
+        ' rounds to 46. A higher fade value fades faster. The step is at least 1, as a fade value
+        ' of 1 would round 49.5 back to 50 and never finish.
         If MusicPlayer.Volume > 0 Then
             If MusicPlayer.Volume < 10 Then
                 MusicPlayer.Volume -= 1
             Else
                 Dim decrease As Double = time * 0.5
-                Dim newVol As Integer = Math.Max(0, CInt(MusicPlayer.Volume - decrease))
+                Dim newVol As Integer = Math.Max(0, Math.Min(MusicPlayer.Volume - 1, CInt(MusicPlayer.Volume - decrease)))
                 MusicPlayer.Volume = newVol
             End If
 
@@ -285,7 +283,7 @@ Partial Public Class Main
                 MusicPlayerSub.Volume -= 1
             Else
                 Dim decrease As Double = time * 0.5
-                Dim newVol As Integer = Math.Max(0, CInt(MusicPlayerSub.Volume - decrease))
+                Dim newVol As Integer = Math.Max(0, Math.Min(MusicPlayerSub.Volume - 1, CInt(MusicPlayerSub.Volume - decrease)))
                 MusicPlayerSub.Volume = newVol
             End If
 

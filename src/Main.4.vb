@@ -626,6 +626,8 @@ sender As Object, e As StoppedEventArgs)
         If brushToDisposeBackground IsNot Nothing Then
             brushToDisposeBackground.Dispose()
         End If
+        tabFont.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -890,8 +892,8 @@ sender As Object, e As StoppedEventArgs)
 
         LblTimer2.ForeColor = Color.Black
         LblTimer2.BackColor = Color.Transparent
-        ' "mm" is the minutes component only, so 61 minutes displays as 01:00.
-        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
+        ' Whole minutes are shown, so 61 minutes displays as 61:00.
+        LblTimer2.Text = $"{Math.Floor(TimerCountDown.TotalMinutes):00}:{TimerCountDown.Seconds:00}"
 
     End Sub
 
@@ -907,7 +909,7 @@ sender As Object, e As StoppedEventArgs)
         If TimerCountDown > New TimeSpan(0) Then
             TimerCountDown -= New TimeSpan(0, 0, 1)
         End If
-        LblTimer2.Text = TimerCountDown.ToString("mm\:ss")
+        LblTimer2.Text = $"{Math.Floor(TimerCountDown.TotalMinutes):00}:{TimerCountDown.Seconds:00}"
 
         ' At zero the countdown stops and shows the overdue colours of LblDiff1.
         If TimerCountDown <= New TimeSpan(0) Then

@@ -50,6 +50,10 @@ Partial Public Class Main
 
         End If
 
+        ' Released with nothing left to restore (playback stopped, or a cut of 0), the next cut
+        ' may start again.
+        Me.blnTuukoku = False
+
     End Function
 
 

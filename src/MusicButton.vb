@@ -20,7 +20,8 @@ Public Class MusicButton
     Private colFile As Color = Color.AliceBlue
 
     Public Sub ResetColor()
-        If String.IsNullOrEmpty(Me.FileNameFull) Then
+        ' The stored leaf name is tested, as FileNameFull is the tile's own folder when it is empty.
+        If String.IsNullOrEmpty(_FileName) Then
             Me.StartButton.Text = "(未設定)"
             Me.StartButton.BackColor = Me.colNoFile
         Else
@@ -30,7 +31,7 @@ Public Class MusicButton
             OrElse s.ToString.ToLower.EndsWith(".wpl") _
             OrElse s.ToString.ToLower.EndsWith(".wav") Then
                 If My.Computer.FileSystem.FileExists(s) Then
-                    If s.EndsWith("wpl") Then
+                    If s.ToLower.EndsWith(".wpl") Then
                         Me.StartButton.BackColor = Me.colList
                     Else
                         Me.StartButton.BackColor = Me.colFile

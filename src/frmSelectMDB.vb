@@ -2,6 +2,8 @@ Imports System.ComponentModel
 Imports System.Data.OleDb
 Public Class frmSelectMDB
     Dim Mode As Short = 0
+    ' Counts the scans, so that an older scan still running stops adding rows.
+    Dim ScanNo As Integer = 0
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         If DataGridView1.CurrentRow IsNot Nothing Then
             My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString()
@@ -17,6 +19,8 @@ Public Class frmSelectMDB
 
     Private Sub DataGridView1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.MouseDoubleClick
         Dim hit_test_info As DataGridView.HitTestInfo = DataGridView1.HitTest(e.X, e.Y)
+        ' Only a double-click on a row chooses; a header or the empty area does not.
+        If hit_test_info.RowIndex < 0 Then Exit Sub
         If DataGridView1.CurrentRow IsNot Nothing Then
             My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString()
         End If
@@ -49,7 +53,7 @@ Public Class frmSelectMDB
 
     Private Async Sub btnSelectDirectory_Click(sender As Object, e As EventArgs) Handles btnSelectDirectory.Click
         FolderBrowserDialog1.SelectedPath = lblSelectedDirectory.Text
-        If FolderBrowserDialog1.ShowDialog() Then
+        If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             lblSelectedDirectory.Text = FolderBrowserDialog1.SelectedPath
             My.Settings.ResultFile = FolderBrowserDialog1.SelectedPath
         End If
@@ -62,6 +66,8 @@ Public Class frmSelectMDB
 
         ' Rows are cleared first so repeated scans do not add duplicates.
         DataGridView1.Rows.Clear()
+        ScanNo += 1
+        Dim thisScan As Integer = ScanNo
 
         ' The saved folder setting is left as it is; only the label falls back.
         If Not My.Computer.FileSystem.DirectoryExists(lblSelectedDirectory.Text) Then
@@ -114,6 +120,7 @@ Public Class frmSelectMDB
                                     ' Yielding between files lets the form repaint while a large
                                     ' folder is read.
                                     Await Task.Yield()
+                                    If thisScan <> ScanNo Then Exit Function
                                 End If
                             End If
                         End Using

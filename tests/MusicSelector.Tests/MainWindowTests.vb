@@ -104,6 +104,21 @@ Public Class MainWindowTests
 
                   MainFixture.WhenShown(Function(x) TypeOf x Is Erabu, Sub(x) CType(x, Erabu).BtnClear.PerformClick())
                   mb.Settei.PerformClick()
+
+                  ' The program's own folder can't be copied into its MusicData: the failure is
+                  ' shown, the tile stays empty, and its folder, made again, is no folder cue.
+                  Dim shown = False
+                  MainFixture.WhenShown(Function(x) x IsNot F.Main AndAlso x.Text = "",
+                                        Sub(x)
+                                            shown = True
+                                            x.Close()
+                                        End Sub)
+                  mb = DropFile("FLPB01", AppHelper.AppDir)
+                  Assert.True(shown, "no message")
+                  Assert.EndsWith("/", PathOf(mb))
+                  Assert.True(IO.Directory.Exists(PathOf(mb)))
+                  mb.ResetColor()
+                  Assert.Equal(Color.Red, mb.StartButton.BackColor)
                   Reload()
                   Assert.Equal("(未設定)", Tile("FLPB01").StartButton.Text)
               End Sub)
@@ -195,8 +210,10 @@ Public Class MainWindowTests
                   F.Main.PageTab.SelectedTab = F.Main.PageC
                   first = DropFile("FLPC02", MakeWav(20))
                   second = DropFile("FLPC03", MakeWav(20))
-                  first.Vol = 40
-                  second.Vol = 40
+                  ' The slowest fade steps by 1 from an even volume too, on either player.
+                  F.Main.tbFade.Value = 1
+                  first.Vol = 10
+                  second.Vol = 10
                   Confirm()
                   first.StartButton.PerformClick()
                   Confirm()
@@ -207,6 +224,7 @@ Public Class MainWindowTests
         Assert.Equal(Color.GreenYellow, F.Run(Function() second.StartButton.BackColor))
         Assert.True(StopAll())
         Assert.True(F.WaitFor(Function() second.StartButton.BackColor = Color.AliceBlue AndAlso F.Main.cmbAudioDevice.Enabled))
+        F.Run(Sub() F.Main.tbFade.Value = 5)
     End Sub
 
     <Fact>
@@ -234,6 +252,18 @@ Public Class MainWindowTests
         Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 25))
         F.Run(Sub() Raise(F.Main, "OnKeyUp", New KeyEventArgs(Keys.Space)))
         Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 50))
+        ' A cut of 0 changes nothing, and the next cut still ducks.
+        F.Run(Sub()
+                  F.Main.nudCut.Value = 0
+                  Raise(F.Main.btnVolCut, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                  Raise(F.Main.btnVolCut, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+              End Sub)
+        F.Run(Sub()
+                  F.Main.nudCut.Value = 50
+                  Raise(F.Main.btnVolCut, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+              End Sub)
+        Assert.True(F.WaitFor(Function() F.Main.MusicPlayer.Volume = 25))
+        F.Run(Sub() Raise(F.Main.btnVolCut, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
         Assert.True(StopAll())
     End Sub
 
