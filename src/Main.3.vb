@@ -13,6 +13,10 @@ Partial Public Class Main
     ''' </summary>
     Private Sub PlayDir(MB As MusicButton)
 
+        ' The dialog shows these labels.
+        lblTitle.Text = MB.Title
+        lblSelected.Text = MB.NameShort
+
         Dim rndm As New Random
         Dim fName As String
         Dim lst As New List(Of String)
@@ -45,8 +49,6 @@ Partial Public Class Main
                 Exit Sub
             End If
             selectedMusicIndex = KFol.SelectedMusicIndex
-            lblTitle.Text = MB.Title
-            lblSelected.Text = MB.NameShort
             TimerChange.Enabled = False
 
 

@@ -102,6 +102,8 @@ Public Class Main_SelectTaikai
     ''' </summary>
     Private Sub DgvTaikai_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles dgvTaikai.MouseDoubleClick
 
+        ' Only a double-click on a row chooses; a header or the empty area does not.
+        If dgvTaikai.HitTest(e.X, e.Y).RowIndex < 0 Then Exit Sub
         Call AfterTaikaiSelect()
 
     End Sub
