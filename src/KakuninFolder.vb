@@ -21,7 +21,7 @@ Public Class KakuninFolder
         Close()
     End Sub
 
-    Private Sub Kakunin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub KakuninFolder_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         lblTitle.Text = Main.lblTitle.Text & "を演奏します"
         lblSelected.Text = Main.lblSelected.Text
 

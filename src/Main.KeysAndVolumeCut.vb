@@ -195,7 +195,7 @@ Partial Public Class Main
                 End Sub
             AddHandler _audioEngine.InputEnded, handler
             _audioEngine.AddInput(volumeProvider)
-            'Form1の再生が終わるのを待つ
+            'ミー送出の再生が終わるのを待つ
             Await tcs.Task
         Else
             'NAudio再生中じゃない場合は…何もせず、かかったときのみ再生

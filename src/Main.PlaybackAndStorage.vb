@@ -228,7 +228,7 @@ Partial Public Class Main
     ''' <summary>
     ''' フェードアウトタイマー（メイン）
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles FadeTimerMain.Tick
+    Private Sub FadeTimerMain_Tick(sender As Object, e As EventArgs) Handles FadeTimerMain.Tick
         If MusicPlayer Is Nothing Then
             FadeTimerMain.Enabled = False
             Exit Sub
@@ -271,7 +271,7 @@ Partial Public Class Main
     ''' <summary>
     ''' フェードアウトタイマー（サブ）
     ''' </summary>
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles FadeTimerSub.Tick
+    Private Sub FadeTimerSub_Tick(sender As Object, e As EventArgs) Handles FadeTimerSub.Tick
         If MusicPlayerSub Is Nothing Then
             FadeTimerSub.Enabled = False
             Exit Sub
@@ -520,7 +520,7 @@ Partial Public Class Main
         End Using
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The Finally block clears this flag even if setup throws.
         _isLoading = True
         Dim pattern As String
@@ -570,7 +570,7 @@ Partial Public Class Main
                 Case "E"
                     RdColorPaternE.Checked = True
             End Select
-            SetColorPatern()
+            SetColorPattern()
 
             Me.Text = "競泳競技用ミュージックセレクターPortable　Version" & My.Application.Info.Version.ToString & "　by caltedor"
 
@@ -741,7 +741,7 @@ Partial Public Class Main
         constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
 
         ' PlayTime is typed as a date so that the format set on column 0 applies. The grid keeps
-        ' one table, refilled for each day, so the column styles set in Form1_Load stay.
+        ' one table, refilled for each day, so the column styles set in Main_Load stay.
         Dim dt As DataTable = TryCast(DgvLog.DataSource, DataTable)
         If dt Is Nothing Then
             dt = New DataTable
@@ -812,7 +812,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub NudNumOfButton_ValueChanged(sender As Object, e As EventArgs) Handles NudNumOfButton.ValueChanged
-        ' Form1_Load sets the value from the setting itself.
+        ' Main_Load sets the value from the setting itself.
         If _isLoading Then Exit Sub
         My.Settings.NumberOfButton = CInt(NudNumOfButton.Value)
     End Sub

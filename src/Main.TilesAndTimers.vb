@@ -8,7 +8,7 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class Main
     Inherits Form
 
-    Private Sub SetColorPatern()
+    Private Sub SetColorPattern()
         If RdColorPaternA.Checked Then
             ' The last two tab pages are excluded and keep their own color.
             For iTab As Integer = 0 To PageTab.TabPages.Count - 3
@@ -631,7 +631,7 @@ sender As Object, e As StoppedEventArgs)
 
     End Sub
 
-    Private Sub PternChanged(sender As Object, e As EventArgs) Handles RdColorPaternA.CheckedChanged, RdColorPaternB.CheckedChanged, RdColorPaternC.CheckedChanged, RdColorPaternD.CheckedChanged, RdColorPaternE.CheckedChanged
+    Private Sub ColorPatternChanged(sender As Object, e As EventArgs) Handles RdColorPaternA.CheckedChanged, RdColorPaternB.CheckedChanged, RdColorPaternC.CheckedChanged, RdColorPaternD.CheckedChanged, RdColorPaternE.CheckedChanged
         If RdColorPaternA.Checked Then
             TbxColorPattern.Text = "A"
 
@@ -651,7 +651,7 @@ sender As Object, e As StoppedEventArgs)
             TbxColorPattern.Text = "E"
         End If
         My.Settings.Save()
-        SetColorPatern()
+        SetColorPattern()
         ' Refresh forces DrawItem to run again so the selected tab header picks up the new page
         ' color.
         PageTab.Refresh()

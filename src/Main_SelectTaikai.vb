@@ -25,14 +25,14 @@ Public Class Main_SelectTaikai
         End If
 
         '大会一覧を取得
-        Call RefleshTaikai()
+        Call RefreshTaikai()
 
     End Sub
 
     ''' <summary>
     ''' 大会一覧を読み込み
     ''' </summary>
-    Private Sub RefleshTaikai()
+    Private Sub RefreshTaikai()
 
         Using SQLcon As New SqlConnection
             Using SQLCom As New SqlCommand
@@ -91,7 +91,7 @@ Public Class Main_SelectTaikai
             ' The list is reloaded only when a server was confirmed.
             If .DialogResult = Windows.Forms.DialogResult.OK Then
                 '大会一覧を再取得
-                Call RefleshTaikai()
+                Call RefreshTaikai()
             End If
         End With
 

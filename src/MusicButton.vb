@@ -116,7 +116,7 @@ Public Class MusicButton
         End Set
     End Property
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         Main.StartMusic(Me)
     End Sub
 

@@ -10,7 +10,7 @@ Public Class MusicList
     'フォームロード
     Private Sub MusicList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'カウント用
-        Dim lngCnt As Integer = 0
+        Dim intCnt As Integer = 0
 
         'dgvのクリア
         dgvList.Rows.Clear()
@@ -31,13 +31,13 @@ Public Class MusicList
                 r.CreateCells(dgvList)
 
                 'カウントアップ
-                lngCnt += 1
+                intCnt += 1
 
                 'No
                 With r
                     ' Only music files are counted, so the numbers stay consecutive past skipped
                     ' files.
-                    .Cells(0).Value = lngCnt
+                    .Cells(0).Value = intCnt
 
                     'タイトル
                     Dim i As Integer = s.LastIndexOfAny({"\"c, "/"c}) + 1
