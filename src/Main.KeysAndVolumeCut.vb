@@ -90,15 +90,15 @@ Partial Public Class Main
         '←→を無効にする
         If PageTab.SelectedTab.Name = "WaterPolo" Then
             ' Marked handled so the arrow keys do not switch tabs on this page.
-            If e.KeyCode = 37 Then '[⇦]キー        
+            If e.KeyCode = Keys.Left Then '[⇦]キー
                 e.Handled = True ' キーイベントをハンドリング済みとする
             End If
-            If e.KeyCode = 39 Then '[⇨]キー
+            If e.KeyCode = Keys.Right Then '[⇨]キー
                 e.Handled = True ' キーイベントをハンドリング済みとする
             End If
         End If
 
-        If e.KeyCode = 32 Then  '[spaceキー]キー またｈttps://learn.microsoft.com/ja-jp/dotnet/visual-basic/developing-apps/programming/computer-resources/how-to-convert-visual-basic-value-codes-to-key-codes
+        If e.KeyCode = Keys.Space Then  '[spaceキー]
             e.Handled = True ' キーイベントをハンドリング済みとする
             ' The cut happens on press and VolumeCutUp runs on release, so Space lowers the music
             ' only while held.
@@ -106,13 +106,13 @@ Partial Public Class Main
         End If
         ' Up, Down and Shift+Enter are only suppressed here; their actions run on KeyUp, once per
         ' press.
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             e.Handled = True ' キーイベントをハンドリング済みとする
         End If
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             e.Handled = True ' キーイベントをハンドリング済みとする
         End If
-        If e.KeyCode = 13 AndAlso e.Shift Then '[Shift + Enter] キー
+        If e.KeyCode = Keys.Enter AndAlso e.Shift Then '[Shift + Enter] キー
             e.Handled = True ' キーイベントをハンドリング済みとする
         End If
     End Sub
@@ -122,16 +122,16 @@ Partial Public Class Main
 #Region "Main_KeyUp KeyUpイベント"
 
     Private Async Sub Main_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
-        If e.KeyCode = 32 Then  '[spaceキー]
+        If e.KeyCode = Keys.Space Then  '[spaceキー]
             Await VolumeCutUp()
         End If
-        If e.KeyCode = 38 Then
+        If e.KeyCode = Keys.Up Then
             VolumeUp()
         End If
-        If e.KeyCode = 40 Then
+        If e.KeyCode = Keys.Down Then
             VolumeDown()
         End If
-        If e.KeyCode = 13 AndAlso e.Shift Then '[Shift + Enter] キー
+        If e.KeyCode = Keys.Enter AndAlso e.Shift Then '[Shift + Enter] キー
             VolumeFadeOut()
         End If
     End Sub

@@ -53,8 +53,8 @@ Public Class SampleCaptureFftProvider
                 FastFourierTransform.FFT(True, FftM, fftBuffer)
 
                 ' 512ビン（f=0 DCから Fs/2 まで）の振幅計算
-                Dim result(511) As Single
-                ' This size must stay FftLength / 2; bin j sits at j × rate / 1024 Hz.
+                Dim result(FftLength \ 2 - 1) As Single
+                ' Bin j sits at j × rate / 1024 Hz.
                 For j As Integer = 0 To result.Length - 1
                     result(j) = CType(Math.Sqrt(fftBuffer(j).X * fftBuffer(j).X + fftBuffer(j).Y * fftBuffer(j).Y), Single)
                 Next

@@ -225,9 +225,9 @@ Public Class SpectrumAnalyzerPanel
         ' ========== 2. グリッド線の描画 ==========
         Dim baselineY As Integer = CInt(panelHeight * MirrorRatio)
         Dim totalWidth As Integer = panelWidth - 2
-        ' 62 is 31 gaps of BarGap; change both together. A 400 px panel leaves 398 px, so each bar
+        ' The gaps between the bars are taken off first. A 400 px panel leaves 398 px, so each bar
         ' is (398 − 62) \ 32 = 10 px wide.
-        Dim barWidth As Integer = Math.Max(1, (totalWidth - 62) \ BarCount)
+        Dim barWidth As Integer = Math.Max(1, (totalWidth - (BarCount - 1) * BarGap) \ BarCount)
 
         ' 水平グリッド線（4本）
         Using gridPen As New Pen(Color.FromArgb(20, 0, 200, 255), 1)
