@@ -353,7 +353,7 @@ Partial Public Class Main
             If MediaP IsNot Nothing Then
                 ' The value is clamped to 0–100 before it goes to the track bar. Any failure is
                 ' ignored.
-                Dim vol As Integer = CInt(MediaP.Volume) ' 0～100に正規化されている前提
+                Dim vol As Integer = MediaP.Volume ' 0～100に正規化されている前提
                 If vol < 0 Then vol = 0
                 If vol > 100 Then vol = 100
                 tbVolume.Value = vol
@@ -407,7 +407,7 @@ Partial Public Class Main
         ' 再生中の音量を取得して設定
         Try
             If MediaP IsNot Nothing Then
-                Dim vol As Integer = CInt(MediaP.Volume) ' 0～100に正規化されている前提
+                Dim vol As Integer = MediaP.Volume ' 0～100に正規化されている前提
                 If vol < 0 Then vol = 0
                 If vol > 100 Then vol = 100
                 tbVolume.Value = vol
@@ -435,13 +435,11 @@ Partial Public Class Main
             ' メインフェードアウト中
             If FadeTimerMain.Enabled AndAlso MusicPlayer IsNot Nothing AndAlso
            MusicPlayer.IsPlaying Then
-                Dim vol As Integer = CInt(MusicPlayer.Volume)
-                tbVolume.Value = vol
+                tbVolume.Value = MusicPlayer.Volume
             ElseIf FadeTimerSub.Enabled AndAlso MusicPlayerSub IsNot Nothing AndAlso
                MusicPlayerSub.IsPlaying Then
                 ' サブフェードアウト中
-                Dim vol As Integer = CInt(MusicPlayerSub.Volume)
-                tbVolume.Value = vol
+                tbVolume.Value = MusicPlayerSub.Volume
             Else
                 ' タイマー停止中
                 If MediaP IsNot Nothing AndAlso MediaP.IsPlaying Then
@@ -645,7 +643,7 @@ Partial Public Class Main
 
     Private Sub SetTabName()
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
         Using conn As New SqliteConnection(constr.ConnectionString)
             conn.Open()
@@ -692,7 +690,7 @@ Partial Public Class Main
 
     Private Sub SaveTabName()
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
         Using conn As New SqliteConnection(constr.ConnectionString)
             conn.Open()
@@ -720,7 +718,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub WriteLog(MB As MusicButton)
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
         Using conn As New SqliteConnection(constr.ConnectionString)
             conn.Open()
@@ -738,7 +736,7 @@ Partial Public Class Main
     ''' </summary>
     Private Sub DtpLog_ValueChanged(sender As Object, e As EventArgs) Handles DtpLog.ValueChanged
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
         ' PlayTime is typed as a date so that the format set on column 0 applies. The grid keeps
         ' one table, refilled for each day, so the column styles set in Main_Load stay.
@@ -777,7 +775,7 @@ Partial Public Class Main
         End If
 
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
         Using conn As New SqliteConnection(constr.ConnectionString)
             conn.Open()
@@ -877,7 +875,7 @@ Partial Public Class Main
 
         'MusicButtonの保存情報を引き出す
         Dim constr As New SqliteConnectionStringBuilder
-        constr.DataSource = AppHelper.AppDir.ToString & "\Setting.sqlite3"
+        constr.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
 
 
         Using conn As New SqliteConnection(constr.ConnectionString)

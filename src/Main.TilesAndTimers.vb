@@ -492,15 +492,8 @@ sender As Object, e As StoppedEventArgs)
     '■入力されたファイルにサポートしたmp3/ wmaが含まれるか。
     Public Function IsMusic(ByVal FName As String) As Boolean
 
-        Dim blnOk As Boolean = False
-
         '■mp3でも、wmaでも、wavでもOK
-        If FName.ToString().ToLower().EndsWith("mp3") OrElse FName.ToString().ToLower().EndsWith("wma") OrElse FName.ToString().ToLower().EndsWith("wav") Then
-            blnOk = True
-
-        End If
-
-        Return blnOk
+        Return FName.ToLower().EndsWith("mp3") OrElse FName.ToLower().EndsWith("wma") OrElse FName.ToLower().EndsWith("wav")
 
     End Function
 
@@ -530,8 +523,8 @@ sender As Object, e As StoppedEventArgs)
         If blnDir Then     '■フォルダごとコピーする
             ' The name after the last backslash (or slash, as dialogs under Mono give) is kept.
             ' C:\a\b.mp3 gives b.mp3. With neither, the index is 0 and the whole string is used.
-            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOfAny({"\"c, "/"c}) + 1
-            FName = OrgFileName.ToString().Substring(intLastDir)
+            Dim intLastDir As Integer = OrgFileName.LastIndexOfAny({"\"c, "/"c}) + 1
+            FName = OrgFileName.Substring(intLastDir)
             NewName = sTo & "\" & FName
             Try
                 My.Computer.FileSystem.CopyDirectory(OrgFileName, NewName)
@@ -540,8 +533,8 @@ sender As Object, e As StoppedEventArgs)
             End Try
 
         Else   '■ファイル単体をコピーする
-            Dim intLastDir As Integer = OrgFileName.ToString().LastIndexOfAny({"\"c, "/"c}) + 1
-            FName = OrgFileName.ToString().Substring(intLastDir)
+            Dim intLastDir As Integer = OrgFileName.LastIndexOfAny({"\"c, "/"c}) + 1
+            FName = OrgFileName.Substring(intLastDir)
             NewName = sTo & "\" & FName
             Try
                 My.Computer.FileSystem.CopyFile(OrgFileName, NewName)
@@ -770,7 +763,7 @@ sender As Object, e As StoppedEventArgs)
     Public Sub MBDataUpdate(ByVal MB As MusicButton)
 
         Dim builder As New SqliteConnectionStringBuilder()
-        builder.DataSource = AppHelper.AppDir.ToString() & "\Setting.sqlite3"
+        builder.DataSource = AppHelper.AppDir & "\Setting.sqlite3"
         Using cn As New SqliteConnection(builder.ConnectionString)
 
             ' Only the file name is stored, not the path. C:\x\song.mp3 is saved as song.mp3.

@@ -36,7 +36,7 @@ Public Class Main_ServerSelect
 
     Private Sub ServerSelect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' An empty setting skips the automatic test on open.
-        If My.Settings.V6Servername.ToString.Length > 0 Then
+        If My.Settings.V6Servername.Length > 0 Then
             TbxServerName.Text = My.Settings.V6Servername
             CheckServerConnection_Click(sender, e)
         End If

@@ -26,10 +26,10 @@ Public Class MusicButton
             Me.StartButton.BackColor = Me.colNoFile
         Else
             Dim s As String = Me.FileNameFull
-            If s.ToString.ToLower.EndsWith(".mp3") _
-            OrElse s.ToString.ToLower.EndsWith(".wma") _
-            OrElse s.ToString.ToLower.EndsWith(".wpl") _
-            OrElse s.ToString.ToLower.EndsWith(".wav") Then
+            If s.ToLower.EndsWith(".mp3") _
+            OrElse s.ToLower.EndsWith(".wma") _
+            OrElse s.ToLower.EndsWith(".wpl") _
+            OrElse s.ToLower.EndsWith(".wav") Then
                 If My.Computer.FileSystem.FileExists(s) Then
                     If s.ToLower.EndsWith(".wpl") Then
                         Me.StartButton.BackColor = Me.colList
@@ -75,8 +75,8 @@ Public Class MusicButton
                 Dim ExCut As String
 
 
-                Dim spos As Integer = (Me.FileNameFull.ToString.LastIndexOf("\")) + 1
-                ExCut = Me.FileNameFull.ToString.Substring(spos)
+                Dim spos As Integer = Me.FileNameFull.LastIndexOf("\") + 1
+                ExCut = Me.FileNameFull.Substring(spos)
 
                 If ExCut.ToLower.EndsWith(".wma") _
                     OrElse ExCut.ToLower.EndsWith(".mp3") _
@@ -100,8 +100,8 @@ Public Class MusicButton
                 ' cleared tile from showing as a folder cue.
                 If Not String.IsNullOrEmpty(value) Then
                     Dim ExCut As String
-                    Dim spos As Integer = (Me.FileNameFull.ToString.LastIndexOf("\")) + 1
-                    ExCut = Me.FileNameFull.ToString.Substring(spos)
+                    Dim spos As Integer = Me.FileNameFull.LastIndexOf("\") + 1
+                    ExCut = Me.FileNameFull.Substring(spos)
                     Me.btnList.Visible = True
                     Me.StartButton.BackColor = Me.colFolder
                     Me.NameShort = ExCut
@@ -205,7 +205,7 @@ Public Property Vol() As Integer
                 End If
             Case Windows.Forms.DialogResult.Yes
                 If Main.FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim syori As String = Main.FolderBrowserDialog1.SelectedPath.ToString
+                    Dim syori As String = Main.FolderBrowserDialog1.SelectedPath
                     '一度作業用フォルダにコピーする
                     syori = Main.CopyToProgramDir(syori, Me.Name, True)
                     If syori = "Error" Then
@@ -329,8 +329,8 @@ Public Property Vol() As Integer
             ' with this tile's values.
             Dim sTitle As String = DragSrc.Title
             Dim sVol As Integer = DragSrc.Vol
-            spos = (DragSrc.FileNameFull.ToString.LastIndexOf("\")) + 1
-            Dim sFile As String = DragSrc.FileNameFull.ToString.Substring(spos)
+            spos = DragSrc.FileNameFull.LastIndexOf("\") + 1
+            Dim sFile As String = DragSrc.FileNameFull.Substring(spos)
             ' Folder swap in three moves: source folder to Tmp, this tile's folder to the source's
             ' name, then Tmp to this tile's name. The source name must be vacated before this
             ' folder can take it.
@@ -345,12 +345,12 @@ Public Property Vol() As Integer
 
             ' The split point is taken before the move. This tile's path string depends only on
             ' its Name, so the move does not change it.
-            spos = (Me.FileNameFull.ToString.LastIndexOf("\")) + 1
+            spos = Me.FileNameFull.LastIndexOf("\") + 1
             If My.Computer.FileSystem.DirectoryExists(MusicDataFolder & Me.Name) Then
                 My.Computer.FileSystem.MoveDirectory(MusicDataFolder & Me.Name, MusicDataFolder & DragSrc.Name)
             End If
             ' The source now owns this tile's former file under its own folder name.
-            DragSrc.FileNameFull = Me.FileNameFull.ToString.Substring(spos)
+            DragSrc.FileNameFull = Me.FileNameFull.Substring(spos)
 
             Main.MBDataUpdate(DragSrc)
             Me.Title = sTitle
@@ -370,7 +370,7 @@ Public Property Vol() As Integer
         ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then
             Dim syori As String
             ' Only the first path of a multi-item drop is used.
-            syori = CType(e.Data.GetData(DataFormats.FileDrop, False), String())(0).ToString
+            syori = CType(e.Data.GetData(DataFormats.FileDrop, False), String())(0)
 
             If My.Computer.FileSystem.FileExists(syori) Then
                 If Main.IsMusic(syori) Then

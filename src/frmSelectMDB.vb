@@ -45,7 +45,7 @@ Public Class frmSelectMDB
         ' The hidden column holds the full path that is saved on selection.
         DataGridView1.Columns("File").Visible = False
 
-        lblSelectedDirectory.Text = My.Settings.ResultFile.ToString
+        lblSelectedDirectory.Text = My.Settings.ResultFile
 
         Await ChangeData()
 
