@@ -238,7 +238,6 @@ Partial Public Class Main
 #End Region
 
     Private Async Function VolumeCutDown() As Task
-        'SYNC:VolumeCutDown
 
         '音量を一時的に[カット値]に下げる
         If blnTuukoku = False And (MusicPlayer.IsPlaying OrElse MusicPlayerSub.IsPlaying) Then

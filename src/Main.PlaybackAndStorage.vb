@@ -6,8 +6,6 @@ Imports NAudio.CoreAudioApi
 Partial Public Class Main
     Inherits Form
 
-    ' -- NAudio 排他モード再生用の共有エンジンと Dictionary
-
     ''' <summary>
     ''' フォルダを選択し再生するプログラム
     ''' </summary>
@@ -257,7 +255,7 @@ Partial Public Class Main
                 AfterStop()
             End If
 
-            ' ---- 音量メーター更新追加 ----
+            ' 音量メーター更新
             Me.UpdateVolumeBar()
         Else
             MusicPlayer.Volume = 0
@@ -295,7 +293,7 @@ Partial Public Class Main
                 MusicPlayerSub.Stop()
                 AfterStopSub()
             End If
-            ' ---- 音量メーター更新追加 ----
+            ' 音量メーター更新
             Me.UpdateVolumeBar()
         Else
             MusicPlayerSub.Volume = 0
@@ -364,7 +362,6 @@ Partial Public Class Main
 
     End Sub
 
-    'A
     'BGMで行える操作達
     '停止
     '一つ下へ
@@ -904,7 +901,6 @@ Partial Public Class Main
                 Try
                     Dim sMB As MusicButton = DicMB(CN)
 
-                    'Systemの情報をMusicButonへ適用するやつを作る
                     sMB.FileNameFull = drr("fileNameFull").ToString
                     sMB.Vol = CInt(drr("StartVol"))
                     sMB.Title = drr("Title").ToString
