@@ -1,8 +1,5 @@
 Imports System.Data.OleDb
 Imports Microsoft.Data.SqlClient
-Imports NAudio.Wave
-Imports NAudio.CoreAudioApi
-Imports System
 
 Partial Public Class Main
     Inherits System.Windows.Forms.Form

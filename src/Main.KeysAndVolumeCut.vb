@@ -1,6 +1,5 @@
 Imports NAudio.Wave
 Imports NAudio.Wave.SampleProviders
-Imports MusicSelector.SharedModule
 Imports System.IO
 
 Partial Public Class Main

@@ -1,8 +1,3 @@
-Imports MusicPlayerApp
-Imports NAudio.CoreAudioApi
-Imports System.Security.Cryptography
-Imports System.Windows.Forms
-
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 

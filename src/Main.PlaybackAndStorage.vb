@@ -1,7 +1,4 @@
-Imports System.Drawing.Imaging
-Imports System.IO
 Imports Microsoft.Data.Sqlite
-Imports NAudio.CoreAudioApi
 
 Partial Public Class Main
     Inherits Form

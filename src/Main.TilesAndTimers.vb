@@ -1,9 +1,6 @@
-Imports MusicSelector.MainMode
 Imports Microsoft.Data.Sqlite
-Imports System.IO
 Imports NAudio.CoreAudioApi
 Imports NAudio.Wave
-Imports Microsoft.VisualBasic.FileIO
 
 Partial Public Class Main
     Inherits Form

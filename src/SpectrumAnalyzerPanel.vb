@@ -1,6 +1,3 @@
-Imports System
-Imports System.Drawing
-Imports System.Windows.Forms
 Imports System.Drawing.Drawing2D
 
 ''' <summary>

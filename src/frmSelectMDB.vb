@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.Data.OleDb
 Public Class frmSelectMDB
     Dim Mode As Short = 0
